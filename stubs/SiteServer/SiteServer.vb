@@ -28,7 +28,7 @@ Module SiteServer
             Using client As TcpClient = listener.AcceptTcpClient()
                 Try
                     Serve(client.GetStream())
-                Catch ex As IOException
+                Catch ex As Exception
                 End Try
             End Using
         Loop
