@@ -233,9 +233,8 @@ Namespace Mono.WebKit
         End Sub
 
         Public Function GetAttribute(ByVal name As String) As String Implements IElement.GetAttribute
-            Dim value As String = ""
-            Attrs.TryGetValue(name, value)
-            Return value
+            Dim value As String = Nothing
+            Return If(Attrs.TryGetValue(name, value), value, "")
         End Function
 
         Public Function HasAttribute(ByVal name As String) As Boolean Implements IElement.HasAttribute
