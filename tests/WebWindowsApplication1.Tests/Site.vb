@@ -52,12 +52,17 @@ Module Site
         gfrm.Show()
         gfrm.g自動実行中 = False
         gfrm.TextBox4.Text = "10"
+        gfrm.txtwait.Text = "0"
         Return gfrm
     End Function
 
     ' Clicks a start button and pumps messages until the script stops; returns the message bar.
     Function Run(ByVal f As Form1, ByVal button As Button) As String
         button.PerformClick()
+        Return Wait(f)
+    End Function
+
+    Function Wait(ByVal f As Form1) As String
         Dim limit As Date = Now.AddMinutes(3)
         Do Until Not f.Timer1.Enabled AndAlso Not f.txtメッセージバー.Text.StartsWith("STEP") OrElse Now > limit
             Application.DoEvents()
