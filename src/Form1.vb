@@ -70,7 +70,7 @@ Public Class Form1
     End Sub
 
     Private Sub DesApplication()
-        Me.Dispose()
+        If Not Me.IsDisposed Then Me.Dispose()
         Application.Exit()
     End Sub
 

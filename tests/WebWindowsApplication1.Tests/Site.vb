@@ -21,7 +21,8 @@ Module Site
         End If
         Dim port As Integer = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Port
         Dim exe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SiteServer.exe")
-        Server = Process.Start("mono", String.Format("""{0}"" {1} ""{2}"" ""{3}"" ""{4}""", exe, port, IO.Path.Combine(dir, "steps.txt"), IO.Path.Combine(dir, "gifts.txt"), dir))
+        Dim args As String = String.Format("""{0}"" {1} ""{2}"" ""{3}"" ""{4}""", exe, port, IO.Path.Combine(dir, "steps.txt"), IO.Path.Combine(dir, "gifts.txt"), dir)
+        Server = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Do
             Try
                 Using client As New Net.Sockets.TcpClient("127.0.0.1", port)
