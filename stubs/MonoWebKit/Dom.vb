@@ -292,7 +292,7 @@ Namespace Mono.WebKit
             End Get
         End Property
 
-        Public Function AppendChild(ByVal child As IElement) As IElement Implements IElement.AppendChild
+        Public Overloads Function AppendChild(ByVal child As IElement) As IElement Implements IElement.AppendChild
             Throw New NotSupportedException()
         End Function
         Public Sub Blur() Implements IElement.Blur

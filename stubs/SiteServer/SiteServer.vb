@@ -3,7 +3,8 @@
 ' pages (gifts.example). It listens on 127.0.0.1; the browsers reach it as their http_proxy, so
 ' requests come in proxy form (GET http://host/path?query HTTP/1.1).
 ' Arguments: [port] [step script file] [gifts file] [pages folder]. The gifts file holds one gift a
-' line, "friend's name,app's name". Files in the pages folder are served as http://pages.example/name.
+' line, "friend's name,app's name"; other lines are skipped. Files in the pages folder are served as
+' http://pages.example/name.
 Module SiteServer
     Dim Script As String
     Dim PagesFolder As String = ""
