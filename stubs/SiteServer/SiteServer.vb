@@ -74,8 +74,10 @@ Module SiteServer
                 Dim gift As String() = Gifts.Find(Function(g) g(0) = id)
                 If gift IsNot Nothing Then
                     Gifts.Remove(gift)
-                    If url.AbsolutePath = "/receive.pl" Then Accepted.Add(gift(1) & "," & gift(2)) Else Declined.Add(gift(1) & "," & gift(2))
-                    Return Page(If(url.AbsolutePath = "/receive.pl", "受け取りました。", "受け取りませんでした。") & " <a href=""list.pl"">戻る</a>")
+                    Dim accept As Boolean = url.AbsolutePath = "/receive.pl"
+                    Dim record As List(Of String) = If(accept, Accepted, Declined)
+                    record.Add(gift(1) & "," & gift(2))
+                    Return Page(If(accept, "受け取りました。", "受け取りませんでした。") & " <a href=""list.pl"">戻る</a>")
                 End If
             Case "gifts.example/result.pl"
                 Return Page("<p id=""accepted"">" & String.Join(";", Accepted) & "</p><p id=""declined"">" & String.Join(";", Declined) & "</p>")

@@ -12,8 +12,9 @@ Module Site
         End If
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         IO.Directory.CreateDirectory(dir)
-        IO.File.WriteAllText(IO.Path.Combine(dir, "steps.txt"), script)
-        IO.File.WriteAllText(IO.Path.Combine(dir, "gifts.txt"), gifts)
+        Dim scriptFile As String = IO.Path.Combine(dir, "steps.txt"), giftFile As String = IO.Path.Combine(dir, "gifts.txt")
+        IO.File.WriteAllText(scriptFile, script)
+        IO.File.WriteAllText(giftFile, gifts)
         If pages IsNot Nothing Then
             For Each page In pages
                 IO.File.WriteAllText(IO.Path.Combine(dir, page.Key), page.Value)
@@ -21,7 +22,7 @@ Module Site
         End If
         Dim port As Integer = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Port
         Dim exe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SiteServer.exe")
-        Dim args As String = String.Format("""{0}"" {1} ""{2}"" ""{3}"" ""{4}""", exe, port, IO.Path.Combine(dir, "steps.txt"), IO.Path.Combine(dir, "gifts.txt"), dir)
+        Dim args As String = String.Format("""{0}"" {1} ""{2}"" ""{3}"" ""{4}""", exe, port, scriptFile, giftFile, dir)
         Server = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         Do
             Try
