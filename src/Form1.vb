@@ -70,6 +70,7 @@ Public Class Form1
     End Sub
 
     Private Sub DesApplication()
+        NotifyIcon1.Visible = False
         If Not Me.IsDisposed Then Me.Dispose()
         Application.Exit()
     End Sub

@@ -26,7 +26,8 @@ Public Class WindowTests
     End Sub
 
     ' Main runs as the program runs it; 終了 is chosen once Form1 has loaded and the external browser
-    ' shows a page, which gWebClose's IE.Quit() clears.
+    ' shows a page, which gWebClose's IE.Quit() clears. The tray icon must be hidden by then: on Mono
+    ' a shown icon is taken out of the tray by its finalizer, after the display has closed.
     <Fact>
     Sub Exit_EndsMainDisposesTheFormAndQuitsTheExternalBrowser()
         Site.Start("")
@@ -41,6 +42,7 @@ Public Class WindowTests
                                End Sub
         modCommon.Main(New String() {})
         Assert.True(gfrm.IsDisposed)
+        Assert.False(gfrm.NotifyIcon1.Visible)
         Assert.Null(modIE.IE.Document)
     End Sub
 End Class
