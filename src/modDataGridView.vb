@@ -117,22 +117,22 @@ Public Sub DataGridViewDataadd2(ByVal loTerText As String, ByVal loName As Strin
         For gli1 = 0 To .Columns.Count - 1
             Select Case .Columns(gli1).HeaderText
                 Case gGVTitleName1
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
                 Case gGVTitleName2
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
                 Case gGVTitleName3
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
                 Case gGVTitleName4
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
                 Case gGVTitleName5
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
                 Case gGVTitleName6
-                    gli1 = gli2
+                    gli2 = gli1
                     Exit For
             End Select
         Next gli1
@@ -141,12 +141,12 @@ Public Sub DataGridViewDataadd2(ByVal loTerText As String, ByVal loName As Strin
         For gli3 = 0 To .Rows.Count - 1
             Select Case .Item(gColCount6, gli3).Value
                 Case loUrl
-                    gli4 = gli4
+                    gli4 = gli3
                     Exit For
             End Select
         Next gli3
 
-        If modCommon.CheckEmpty(gli1) = True Then
+        If modCommon.CheckEmpty(gli2) = True Then
             Exit Sub
         End If
 
