@@ -1,6 +1,6 @@
 Module modIE
     ''' <summary>
-    ''' Late-bound COM object, created once and reused by later calls.
+    ''' Late-bound COM object, created once and reused by later calls until gWebClose releases it.
     ''' </summary>
     Public IE As Object
     Public f = Nothing
@@ -42,6 +42,7 @@ Module modIE
             ' called afterwards.
             IE.Quit()
             System.Runtime.InteropServices.Marshal.ReleaseComObject(IE)
+            IE = Nothing
         End If
     End Sub
 
