@@ -82,10 +82,10 @@ Module modIECache
         ''' <summary>
         ''' PreserveSig returns the HRESULT as a value instead of turning it into an exception.
         ''' </summary>
-        <PreserveSig()> Function [Next](celt As UInteger, <Out()> rgelt As STATURL, <Out()> pceltFetched As UInteger) As UInteger
+        <PreserveSig()> Function [Next](celt As UInteger, <Out()> ByRef rgelt As STATURL, <Out()> ByRef pceltFetched As UInteger) As UInteger
         Sub Skip(celt As UInteger)
         Sub Reset()
-        Sub Clone(<Out()> ppenum As IEnumSTATURL)
+        Sub Clone(<Out()> ByRef ppenum As IEnumSTATURL)
         Sub SetFilter(<MarshalAs(UnmanagedType.LPWStr)> poszFilter As String, dwFlags As UInteger)
     End Interface
 
