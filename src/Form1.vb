@@ -551,6 +551,7 @@ L2:
         End Select
 L0:     Exit Function
 L2:
+        If Err.Number <> 0 Then buf_err_String = Err.Description
         step_action = True
     End Function
 
