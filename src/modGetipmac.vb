@@ -36,6 +36,8 @@ Module modGetipmac
                 Next str
             End If
         Next instance
+        group.Dispose()
+        searcher.Dispose()
 
         'MACアドレスが取得できない場合の処理
         If modCommon.CheckEmpty(buf_mac) = True Then GoTo L1
