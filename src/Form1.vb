@@ -294,7 +294,7 @@ L2:
         On Error GoTo L2
 
         Dim MixiUrlAppli As HtmlElement
-        Dim long10 As Long
+        Dim loLinkCount As Long
         Select Case loStepEvent1(gStepNo)
             Case "ACCEPT"
                 '受け取り
@@ -412,10 +412,10 @@ L2:
                 Next
             Case "A_CLK1"
                 loPutメッセージバー("STEP" & gStepNo & " 処理中:リンククリックA")
-                long10 = 1
+                loLinkCount = 1
                 For Each MixiUrlAppli In WebBrowser1.Document.GetElementsByTagName("A")
                     If InStr(MixiUrlAppli.GetAttribute("href"), loStepEvent3(gStepNo)) <> 0 Then
-                        If stepcount1 = long10 Then
+                        If stepcount1 = loLinkCount Then
                             'コントロールにかかわらずクリック前には一度処理を返します
                             ClickWait()
                             gSettimer_Stert()
@@ -423,7 +423,7 @@ L2:
                             gSettimer_check()
                             Exit For
                         Else
-                            long10 = long10 + 1
+                            loLinkCount = loLinkCount + 1
                         End If
                     End If
                 Next
@@ -593,7 +593,7 @@ L0:
     End Sub
     Dim DataGridViewCount As Integer = 0
 
-    Private Sub WebBrowser11_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
+    Private Sub WebBrowser1_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
 
         gGetHtmlTime = Now
         blnAHERFflg = False

@@ -22,17 +22,17 @@ Module modCommon
     ''' and "&lt;/b&gt;" finds positions 2 and 6 and returns Mid(5, 1) = "X". Any error jumps to L0
     ''' and returns Nothing.
     ''' </summary>
-    Public Function GetWebString(ByVal strBuf_String As String, ByVal bufStringUUU1 As String, ByVal bufStringUUU2 As String) As String
+    Public Function GetWebString(ByVal strBuf_String As String, ByVal strStartMarker As String, ByVal strEndMarker As String) As String
         On Error GoTo L0
 
-        bufStringUUU1 = StrConv(bufStringUUU1, VbStrConv.Uppercase)
-        bufStringUUU2 = StrConv(bufStringUUU2, VbStrConv.Uppercase)
+        strStartMarker = StrConv(strStartMarker, VbStrConv.Uppercase)
+        strEndMarker = StrConv(strEndMarker, VbStrConv.Uppercase)
 
-        Dim glo数字 As Integer, gli最後 As Integer
+        Dim glo開始 As Integer, gli最後 As Integer
         Dim gls数値 As String
-        glo数字 = InStr(strBuf_String, bufStringUUU1)
-        gli最後 = InStr(glo数字, strBuf_String, bufStringUUU2)
-        gls数値 = Mid(strBuf_String, glo数字 + bufStringUUU1.Length, gli最後 - (glo数字 + bufStringUUU1.Length))
+        glo開始 = InStr(strBuf_String, strStartMarker)
+        gli最後 = InStr(glo開始, strBuf_String, strEndMarker)
+        gls数値 = Mid(strBuf_String, glo開始 + strStartMarker.Length, gli最後 - (glo開始 + strStartMarker.Length))
         Return Trim(gls数値)
 L0:
     End Function
