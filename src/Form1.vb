@@ -78,11 +78,6 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         On Error GoTo L0
         Me.Hide()
-        Dim loCount1 As Integer = 0
-        Dim loCnt1 As Long
-        Dim strFormmode As String
-        Dim loSearchTags As String = _
-            "<BR>" & vbLf
         gErr_No = 0
 
 
@@ -90,8 +85,7 @@ Public Class Form1
         gErr_No = 1
         WebBrowser_GetUrl(WebBrowser2, gDefo設定1)
         '一括表示の読み込み
-        strFormmode = WebBrowser2.DocumentText
-        gStep_Event(gStepEvent1_1, gStepEvent1_2, gStepEvent1_3, strFormmode)
+        gStep_Event(gStepEvent1_1, gStepEvent1_2, gStepEvent1_3, WebBrowser2.DocumentText)
         gErr_No = 2
         ToolStripStatusLabel1.Text = gAlert
         gErr_No = 3
@@ -113,7 +107,6 @@ Public Class Form1
         lo簡単設定_選択()
 
         g停止flg = False
-        loCnt1 = 0
         gWebCreateIe(False)
         Exit Sub
 L0:     MsgBox("エラーNo" & gErr_No & ":" & Err.Description, , "実行エラー")
@@ -500,7 +493,7 @@ L2:
                                     Dim lwait As Integer
                                     Dim loGetHtmlTime As Date = Now
                                     lwait = txtwait.Text
-                                    Do While DateAdd(DateInterval.Second, CDbl(lwait) / 1000, loGetHtmlTime) >= Now
+                                    Do While DateAdd(DateInterval.Second, lwait / 1000, loGetHtmlTime) >= Now
                                         Application.DoEvents()
                                     Loop
                                     Exit For

@@ -30,11 +30,7 @@ Module ini
     ''' folder. Main runs this before any setting is read.
     ''' </summary>
     Public Sub GetIniSettingInit()
-        Dim data As String
-
-        data = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & gIniFileName
-
-        If System.IO.File.Exists(data) Then
+        If System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\" & gIniFileName) Then
             gIniFilePath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\"
         Else
             gIniFilePath = GetAppPath() & "\"
@@ -44,12 +40,12 @@ Module ini
     Function GetIni(ByVal ApName As String, ByVal KeyName As String, _
     ByVal Defaults As String, ByVal Filename As String) As String
 
-        Dim buf As String, ret As Integer
+        Dim buf As String
         ' Values longer than 254 characters are cut off. The result ends at the first NUL, so
         ' "abc" followed by Chr(0) and padding comes back as "abc". Filename needs a full path,
         ' because a bare name is looked up in the Windows directory.
         buf = Space(255)
-        ret = GetPrivateProfileString(ApName, KeyName, Defaults, buf, Len(buf), Filename)
+        GetPrivateProfileString(ApName, KeyName, Defaults, buf, Len(buf), Filename)
         GetIni = Left(buf, InStr(buf, Chr(0)) - 1)
 
     End Function
@@ -57,8 +53,7 @@ Module ini
     Sub PutIni(ByVal ApName As String, ByVal KeyName As String, _
       ByVal Param As String, ByVal Filename As String)
 
-        Dim ret As Integer
-        ret = WritePrivateProfileString(ApName, KeyName, Param, Filename)
+        WritePrivateProfileString(ApName, KeyName, Param, Filename)
 
     End Sub
 

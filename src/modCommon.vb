@@ -29,11 +29,9 @@ Module modCommon
         strEndMarker = StrConv(strEndMarker, VbStrConv.Uppercase)
 
         Dim glo開始 As Integer, gli最後 As Integer
-        Dim gls数値 As String
         glo開始 = InStr(strBuf_String, strStartMarker)
         gli最後 = InStr(glo開始, strBuf_String, strEndMarker)
-        gls数値 = Mid(strBuf_String, glo開始 + strStartMarker.Length, gli最後 - (glo開始 + strStartMarker.Length))
-        Return Trim(gls数値)
+        Return Trim(Mid(strBuf_String, glo開始 + strStartMarker.Length, gli最後 - (glo開始 + strStartMarker.Length)))
 L0:
     End Function
 
@@ -87,7 +85,7 @@ L0:
         ' Only the first two arguments are kept, because gArgs has indexes 0 and 1. The rest are
         ' dropped.
         For Each s In CmdArgs
-            gArgs(i) = s.ToString()
+            gArgs(i) = s
             i = i + 1
             '配列の要素数より大きくならないようにする
             If i >= UBound(gArgs) + 1 Then
@@ -118,7 +116,6 @@ L0:
     ) As Long
         Dim sjisENC As System.Text.Encoding
 
-        Dim lngLength As Long
         Dim lngCheckMaxLength As Long
         Dim lngCheckPoint As Long
         Dim strChk As String
@@ -184,9 +181,7 @@ L0:
         On Error GoTo L0
 
         gUpDate = False
-        Dim gli1 As MsgBoxResult
-        gli1 = MsgBox("アップデート用の画面を表示します。よろしいですか？", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-        If gli1 = MsgBoxResult.No Then
+        If MsgBox("アップデート用の画面を表示します。よろしいですか？", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Function
         End If
 
