@@ -96,7 +96,7 @@ Public Sub DataGridViewDataadd(ByVal loName As String, ByVal loIGreeting As Stri
         .Item(gColCount2, gmodDataGridView.Rows.Count - 1).Value = loIGreeting
         ' The value must equal an item of the combo column, or the grid raises DataError when
         ' drawing the cell.
-        .Item(gColCount3, gmodDataGridView.Rows.Count - 1).Value = "通常挨拶"
+        .Item(gColCount3, gmodDataGridView.Rows.Count - 1).Value = gComboBoxCol1
         .Item(gColCount4, gmodDataGridView.Rows.Count - 1).Value = loProf
         .Item(gColCount5, gmodDataGridView.Rows.Count - 1).Value = loYGreeting
         .Item(gColCount6, gmodDataGridView.Rows.Count - 1).Value = loUrl
